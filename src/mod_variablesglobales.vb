@@ -224,9 +224,9 @@ Public Module mod_variablesglobales
     End Function
 
     Public Function Encriptar(aEncriptar As String) As String
-        Dim cDES As New Variables.Encryption.Symmetric(Variables.Encryption.Symmetric.Provider.Rijndael, True)
+        Dim cRijndael As New Variables.Encryption.Symmetric(Variables.Encryption.Symmetric.Provider.Rijndael, True)
         Dim aKey As New Variables.Encryption.Data("My Password")
-        Dim aEncrypt As Variables.Encryption.Data = cDES.Encrypt(New Variables.Encryption.Data(aEncriptar), aKey)
+        Dim aEncrypt As Variables.Encryption.Data = cRijndael.Encrypt(New Variables.Encryption.Data(aEncriptar), aKey)
 
         Encriptar = aEncrypt.ToBase64
 
@@ -241,13 +241,13 @@ Public Module mod_variablesglobales
             aDesencriptar = aDesencriptar.Replace("~", "+")
         End If
 
-        Dim cDES As New Variables.Encryption.Symmetric(Variables.Encryption.Symmetric.Provider.Rijndael, True)
+        Dim cRijndael As New Variables.Encryption.Symmetric(Variables.Encryption.Symmetric.Provider.Rijndael, True)
         Dim aKey As New Variables.Encryption.Data("My Password")
-        Dim aDecrypt As New Variables.Encryption.Data()
-        aDecrypt.Base64 = aDesencriptar
-        Dim aEncrypt As Variables.Encryption.Data = cDES.Decrypt(aDecrypt, aKey)
+        Dim aEncrypt As New Variables.Encryption.Data()
+        aEncrypt.Base64 = aDesencriptar
+        Dim aDecrypt As Variables.Encryption.Data = cRijndael.Decrypt(aEncrypt, aKey)
 
-        Desencriptar = aEncrypt.ToString
+        Desencriptar = aDecrypt.ToString
 
     End Function
 
